@@ -531,7 +531,7 @@ Public Class RptMT2164_Out
         If gudtラジオボックス項目Data(R_Count).mintFlag = 1 Then
             Me.lbl11.Visible = True
 
-            Select Case gintRbn2_Type
+            Select Case gintRbnFlag2
                 Case 1
                     Me.lbl11.Text = gudtラジオボックス項目Data(R_Count).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(R_Count).mstrchkNm1
                 Case 2
@@ -676,7 +676,7 @@ Public Class RptMT2164_Out
                             dtbTitle.Rows.Add(dtbrow)
                         End If
 
-                        If .gudt項目Data(i).mintFlag = 10 Or .gudt項目Data(i).mintFlag = 10 Then
+                        If .gudt項目Data(i).mintFlag = 10 Or .gudt項目Data(i).mintFlag = 11 Then
                             intJ = intJ + 1
                             dtbrow = dtbTitle.NewRow
 

@@ -415,6 +415,7 @@ Public Class mFrmMT2164
             .gudtチェックボックス項目Data(2).mblnchkNm1_Chk = True
             ' This blocks until the dialog closes. Close then ends Application.Run.
             .ShowDialog()
+            Enabled = True      'Mono: a disabled form ignores Close
             Close()
         End With
     End Sub
