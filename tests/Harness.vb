@@ -202,6 +202,14 @@ Friend Module Harness
         Assert.Equal(steps.Length, intI)
     End Sub
 
+    Friend Function PdfText(file As String) As String
+        Dim p As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & file & """ -") With {
+            .UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Text.Encoding.UTF8})
+        Dim strText As String = p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+        Return strText
+    End Function
+
     Friend Function Lines(file As String) As String()
         Return IO.File.ReadAllLines(file, Sjis)
     End Function

@@ -36,6 +36,7 @@ Public Class JobTests
     Public Sub F8WritesCsvOfChosenStoresAndPeriod()
         Prepare()
         Seed()
+        File.Delete(CsvFile)
         Run(OnDialog(Sub()
                          Input("1", "2", "2026/12/15", "2026/12/16")
                          Dlg().chk1_1.Checked = True
@@ -53,6 +54,161 @@ Public Class JobTests
                       "99999,店舗合計,1,ＡＢＣカード,売上,20261216,1,1,100,500,山田太郎,1000,一括,",
                       "99999,店舗合計,1,ＡＢＣカード,返品,20261216,2,2,200,0,,500,一括,",
                       "99999,店舗合計,2,ＸＹＺカード,売上,20261215,1,1,101,0,,2000,３回,"}, Lines(CsvFile))
+    End Sub
+
+    Private Shared Function Pages(f As mFrmRptPrint) As String()
+        Dim doc = f.Viewer1.Document
+        f.Close()
+        Return doc.Pages.Select(Function(pg) String.Join("|", pg.Items.Where(Function(it) it.Kind = DataDynamics.ActiveReports.Document.PageItemKind.Text).
+                                                                     Select(Function(it) it.Text.Trim()))).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub F5ShowsReportGroupedByStoreAndCardWithTotals()
+        Prepare()
+        Seed()
+        Dim strDetail() As String = Nothing, strSum() As String = Nothing
+        Run(OnDialog(Sub()
+                         Input("1", "2", "2026/12/15", "2026/12/16")
+                         Dlg().chk1_1.Checked = True
+                         Press(5)
+                     End Sub),
+            OnForm(Of mFrmRptPrint)(Sub(f) strDetail = Pages(f)),
+            OnDialog(Sub()
+                         Input("1", "2", "2026/12/16", opt:=3)
+                         Dlg().chk2_1.Checked = False
+                         Press(5)
+                     End Sub),
+            OnForm(Of mFrmRptPrint)(Sub(f) strSum = Pages(f)),
+            OnDialog(Sub() Press(1)))
+        ' A page per store and one for the store total; a line per payment, the card and store totals.
+        Assert.Equal(3, strDetail.Length)
+        Assert.Contains("|1|3|/|頁|", strDetail(0))
+        Assert.Contains("|3|3|/|頁|", strDetail(2))
+        Assert.Contains("店舗:|1|本店", strDetail(0))
+        Assert.Contains("2026/12/16|500|山田太郎|1,000|一括|売上", strDetail(0))
+        Assert.Contains("1|ＡＢＣカード|1,000|1|", strDetail(0))
+        Assert.Contains("2|ＸＹＺカード|2,000|1|店舗計|3,000", strDetail(0))
+        Assert.Contains("店舗:|2|駅前店", strDetail(1))
+        Assert.Contains("店舗:|店舗合計", strDetail(2))
+        Assert.Contains("|1|ＡＢＣカード|1,500|2|", strDetail(2))
+        Assert.Contains("|2|ＸＹＺカード|2,000|1|店舗計|3,500", strDetail(2))
+        Assert.Contains("店舗コード:|基準年月:|基準日付:|～|1|2|2026/12|2026/12/15|期間指定      期間指定", strDetail(0))
+        ' Without 明細を印字する only the totals; the period option 3 is printed.
+        Assert.DoesNotContain("山田太郎", String.Join("|", strSum))
+        Assert.Contains("1|ＡＢＣカード|1,500|2|2|ＸＹＺカード|2,000|1|店舗計|3,500", strSum(2))
+        Assert.Contains("期間指定      月　次", strSum(0))
+    End Sub
+
+    <Fact>
+    Public Sub F7WritesPdfAndShowsIt()
+        Prepare()
+        Seed()
+        Dim strPdf As String = Path.Combine(WorkDir, "クレジット明細表_MT2164.PDF")
+        File.Delete(strPdf)
+        Dim blnShown As Boolean
+        Run(OnDialog(Sub()
+                         Input("1", "2", "2026/12/16")
+                         Press(7)
+                     End Sub),
+            Answer("CommonDialog", True),
+            OnForm(Of mFrmRptPrint)(Sub(f) blnShown = Pages(f).Length = 1),
+            OnDialog(Sub() Press(1)))
+        Assert.True(blnShown)
+        Dim strText As String = PdfText(strPdf)
+        Assert.Contains("クレジット明細表", strText)
+        Assert.Contains("ＡＢＣカード", strText)
+    End Sub
+
+    ' Shift+F5 chooses the printer: F6 prints there and the next start shows it in the header.
+    <Fact>
+    Public Sub ShiftF5ChoosesPrinterThatF6PrintsTo()
+        Prepare()
+        Seed()
+        Dim strOut As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Directory.CreateDirectory(strOut)
+        Dim intBefore As Integer = Directory.GetFiles(strOut).Length
+        Dim strPrinter As String = ""
+        Run(OnDialog(Sub() Press(17)),
+            OnForm(Of FrmMT2164_設定)(Sub(f)
+                                        f.lstPrinter.SelectedItem = "PDF"
+                                        f.btnOK.PerformClick()
+                                    End Sub),
+            OnDialog(Sub()
+                         Input("1", "1", "2026/12/16")
+                         Press(6)
+                     End Sub),
+            OnDialog(Sub() Press(1)))
+        Run(OnDialog(Sub()
+                         strPrinter = Dlg().CntHP.mcntHP_NAME(11) & "," & gstrPrinterNm
+                         Press(1)
+                     End Sub))
+        Assert.Equal("PDF,PDF", strPrinter)
+        Dim deadline As Date = Now.AddSeconds(60)
+        Do While Directory.GetFiles(strOut).Length = intBefore AndAlso Now < deadline
+            Threading.Thread.Sleep(500)
+        Loop
+        Threading.Thread.Sleep(1000)
+        Dim strNew As String = Directory.GetFiles(strOut).OrderBy(Function(f) File.GetLastWriteTime(f)).Last()
+        Assert.Contains("店舗合計", PdfText(strNew))
+    End Sub
+
+    ' Shift+F1 takes only an operator of the master; F1 saves it and the next start shows it.
+    <Fact>
+    Public Sub ShiftF1ChangesOperatorAndF1SavesIt()
+        Prepare()
+        Seed()
+        Dim strMsg As String = "", strHead As String = ""
+        Dim enter = Function(no As String) OnForm(Of cls共通.mFrmPassWord)(Sub(f)
+                                                                            f.txt担当者.Text = no
+                                                                            f.btnOK.PerformClick()
+                                                                        End Sub)
+        Run(OnDialog(Sub() Press(13)), enter("99"),
+            OnDialog(Sub()
+                         strMsg = Msg()
+                         Press(13)
+                     End Sub), enter("42"),
+            OnDialog(Sub()
+                         strHead = Dlg().CntHP.mcntHP_NAME(8)
+                         Press(1)
+                     End Sub))
+        Assert.Equal("担当者番号が登録されていません。", strMsg)
+        Assert.Equal("00042", strHead)
+        Assert.Equal("00042", Settings().Xml初期設定.Xml担当者)
+        Run(OnDialog(Sub()
+                         strHead = Dlg().CntHP.mcntHP_NAME(8)
+                         Press(1)
+                     End Sub))
+        Assert.Equal("00042", strHead)
+    End Sub
+
+    ' A bad box blocks output with message 17; F3 puts the first values back and output goes on.
+    <Fact>
+    Public Sub F3DropsBadInputAndOutputGoesOn()
+        Prepare()
+        Dim strMemo As String = "", strMsg17 As String = "", strAfter As String = "", strNoData As String = ""
+        Run(OnDialog(Sub()
+                         Dlg().txt店舗From.Text = "abc"
+                         Dlg().txt店舗From.Focus()
+                         Dlg().txt店舗To.Focus()
+                         strMemo = Msg()
+                         Press(5)
+                         strMsg17 = Msg()
+                         Press(3)
+                         strAfter = Dlg().txt店舗From.Text & Dlg().mblnERR_On & Msg()
+                         Dlg().txt日付From.Text = "20261216"
+                         Press(5)
+                     End Sub),
+            Answer("MessageBox", True, Sub(f) strNoData = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or
+                                                                        Reflection.BindingFlags.NonPublic).GetValue(f)),
+            OnDialog(Sub()
+                         strAfter &= Dlg().txt日付From.Text
+                         Press(1)
+                     End Sub))
+        Assert.Equal("店舗を設定してください。　０－９９９９９", strMemo)
+        Assert.Equal("入力エラーがあります。エラーの項目を訂正してください。", strMsg17)
+        Assert.Equal("0False2026/12/16", strAfter)
+        Assert.Equal("該当するデータがありません。", strNoData)
     End Sub
 
 End Class
