@@ -154,6 +154,7 @@ Namespace Frmプリント範囲
 #Region "フォーム処理"
         Private Sub mFrmプリント範囲_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
             glngIni担当者 = CLng(Val(gobjCommDB.Xml初期設定.Xml担当者))
+            gcntFP = CntFP      '帳票の進捗もこのパネルに
             subMaster_Get(gdtbTenpo, "SELECT TENPO, NAME AS NM FROM TENPO WHERE KAISYA = :KAISYA ORDER BY TENPO")
             subMaster_Get(gdtbBumon, "SELECT BUMON, NAME AS NM FROM BUMON WHERE KAISYA = :KAISYA ORDER BY BUMON")
             'Monoでは枠の分だけ小さくなるため表示前に再設定
@@ -383,6 +384,9 @@ Namespace Frmプリント範囲
             Select Case intKey
                 Case C_F中止
                     subValue_Init()
+                    For intI As Integer = 0 To gFrm店舗選択.mintTenpo_Max - 1
+                        gFrm店舗選択.mudtTENPO_SET(intI).blnTSEL = True
+                    Next
                     CntFP.mcntFPstrMsg = ""
                     CntFP.cntsubFP_Disp(5)
                     RaiseEvent Frmプリント範囲_Disp_New_Go()

@@ -30,7 +30,7 @@ Namespace Frmモニター明細
         Private Const mstrTABLE As String = "CARD_JNL"
         Private ReadOnly mdic条件 As New Dictionary(Of Integer, String) From {{1, "S_DATE"}, {3, "TENPO"}, {18, "KUBN"}, {28, "DATA2"}}
         Private ReadOnly mdic取得 As New Dictionary(Of Integer, String) From {{2, "S_DATE"}, {3, "TENPO"}, {4, "REGNO"}, {5, "DENP"},
-            {7, "GYO"}, {9, "KUBN"}, {10, "CCD"}, {15, "DATA1"}, {16, "DATA2"}, {17, "DATA3"}, {18, "DATA4"}}
+            {7, "GYO"}, {9, "KUBN"}, {10, "CCD"}, {15, "DATA1"}, {17, "DATA3"}, {18, "DATA4"}}
         Private ReadOnly mstrKEY() As String = {"S_DATE", "TENPO", "REGNO", "DENP", "GYO"}
 #End Region
 
@@ -48,11 +48,14 @@ Namespace Frmモニター明細
         End Sub
 
         Private Sub sub抽出実行()
-            pbr抽出.Value = 1
-            Me.Refresh()
-            subデータ取得()
-            pbr抽出.Value = 2
-            Me.DialogResult = DialogResult.OK
+            Try
+                pbr抽出.Value = 1
+                Me.Refresh()
+                subデータ取得()
+                pbr抽出.Value = 2
+            Finally
+                Me.DialogResult = DialogResult.OK
+            End Try
         End Sub
 
         Private Sub subデータ取得()

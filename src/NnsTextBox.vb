@@ -1,7 +1,7 @@
 Imports System.Text
 
 Namespace NnsTextBox
-    ' 入力をShift_JISのバイト数(MaxByte)までに抑えるテキストボックス
+    ' 入力をShift_JISのバイト数(MaxByte)までに抑えるテキストボックス(プログラムからの設定は抑えない)
     Public Class NnsTextBox
         Inherits TextBox
 
@@ -10,7 +10,7 @@ Namespace NnsTextBox
 
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             Dim strT As String = Me.Text
-            If MaxByte > 0 AndAlso mencSJIS.GetByteCount(strT) > MaxByte Then
+            If MaxByte > 0 AndAlso Me.Focused AndAlso mencSJIS.GetByteCount(strT) > MaxByte Then
                 Do While mencSJIS.GetByteCount(strT) > MaxByte
                     strT = strT.Substring(0, strT.Length - 1)
                 Loop

@@ -1863,8 +1863,6 @@ Public Class mFrmMT2164
 
                         If Fncデータ取得実行() = True Then
                             subＣＳＶ書出処理()
-                            .CntFP.mcntFPstrMsg = ""
-                            Call .CntFP.cntsubFP_Disp(5)
                         End If
                     End If
             End Select

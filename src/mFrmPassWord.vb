@@ -6,6 +6,7 @@ Namespace cls共通
 
         '表示の度に空から入力
         Private Sub mFrmPassWord_VisibleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.VisibleChanged
+            If Not Me.Visible Then Exit Sub
             txt担当者.Text = ""
             Me.ActiveControl = txt担当者
         End Sub

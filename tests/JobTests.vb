@@ -16,6 +16,7 @@ Public Class JobTests
                          Assert.Equal("99999", Dlg().txt店舗To.Text)
                          Assert.Equal(Today.ToString("yyyy\/MM\/dd"), Dlg().txt日付From.Text)
                          Assert.Equal(Today.ToString("yyyy\/MM"), Dlg().txt年月From.Text)
+                         Assert.Equal(Today.ToString("yyyy\/MM\/01"), Dlg().txt年月日From.Text)
                          Assert.True(Dlg().rbn2_6.Checked AndAlso Dlg().txt日付To.Visible)
                          Assert.True(Dlg().chk1_2.Checked AndAlso Dlg().chk2_1.Checked AndAlso Not Dlg().chk1_1.Checked)
                          Press(1)
@@ -44,6 +45,7 @@ Public Class JobTests
                      End Sub),
             Answer("CommonDialog", True),
             OnDialog(Sub()
+                         Assert.Equal("ＣＳＶ書出しが終わりました。", Msg())
                          Press(1)
                      End Sub))
         Assert.Equal({"クレジット明細表(MT2164)",

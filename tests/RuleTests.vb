@@ -71,11 +71,16 @@ Public Class RuleTests
                                      Input("1", "2", "2026/12/16")
                                      Press(8)
                                  End Sub)
-        Run(f8, Answer("CommonDialog", False), f8,
+        Dim strCancel As String = ""
+        Run(f8, Answer("CommonDialog", False), OnDialog(Sub()
+                                                            strCancel = Msg()
+                                                            Press(8)
+                                                        End Sub),
             Answer("CommonDialog", True, Sub(f) AllControls(f).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text =
                                                 Path.Combine(strSub, "a.csv")),
             OnDialog(Sub() Press(1)))
         Assert.False(File.Exists(CsvFile))
+        Assert.Equal("ＣＳＶ書出しを中止しました。", strCancel)
         Assert.Equal(4, Lines(Path.Combine(strSub, "a.csv")).Length)
         Run(f8, Answer("CommonDialog", False, Sub(f) strOffered = gobjCommDB.mstrCSV_Write_Path), OnDialog(Sub() Press(1)))
         Assert.Equal(strSub, strOffered)

@@ -34,6 +34,6 @@ INSERT INTO MSG (NO, MSG1) VALUES (25, '印刷が終わりました。');
 INSERT INTO MSG (NO, MSG1) VALUES (26, 'ＣＳＶファイルを選んでください。');
 INSERT INTO MSG (NO, MSG1) VALUES (27, 'ＣＳＶ書出しが終わりました。');
 INSERT INTO MSG (NO, MSG1) VALUES (28, 'ＰＤＦファイルを選んでください。');
-INSERT INTO MSG (NO, MSG1) VALUES (29, 'ＰＤＦを出力しています。');
+INSERT INTO MSG (NO, MSG1) VALUES (29, 'ＰＤＦファイルに出力しました。');
 INSERT INTO MSG (NO, MSG1) VALUES (37, 'データを抽出しています。');
 INSERT INTO MSG (NO, MSG1) VALUES (90, '画面定義ファイルを読み込めませんでした。');

@@ -94,8 +94,6 @@ Namespace System.Data.OracleClient
         Public Overrides Property DesignTimeVisible As Boolean
         Public Overrides Property UpdatedRowSource As UpdateRowSource
 
-        Public Sub New()
-        End Sub
         Public Sub New(ByVal strSql As String, ByVal cnn As OracleConnection)
             CommandText = strSql
             Connection = cnn
