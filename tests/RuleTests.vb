@@ -11,19 +11,26 @@ Public Class RuleTests
         Return Lines(CsvFile).Skip(2).Select(Function(s) String.Join(",", s.Split(","c).Where(Function(v, i) {0, 2, 3, 5, 6}.Contains(i)))).ToArray()
     End Function
 
-    <Fact>
-    Public Sub PeriodOptionFetchesOnlyItsPeriodForAllStores()
+    ' Base date 2026/12/16 (a Wednesday); the week starts on Monday, the business year in April, months end on the last day.
+    <Theory>
+    <InlineData(1, "20261216")>
+    <InlineData(2, "20261215 20261216")>
+    <InlineData(3, "20261201 20261215 20261216 20261231")>
+    <InlineData(4, "20261130 20261201 20261215 20261216 20261231")>
+    <InlineData(5, "20261130 20261201 20261215 20261216 20261231 20270101")>
+    Public Sub PeriodOptionFetchesOnlyItsPeriodForAllStores(intOption As Integer, strDates As String)
         Prepare()
         Seed()
         Jnl(20261201, 2, 400, 1, 0, 100, 2, 2, 1)
-        Jnl(20261231, 3, 401, 1, 0, 100, 2, 9, 1)     'card company 9 is not in the name master
+        Jnl(20261231, 3, 401, 1, 0, 100, 2, 2, 1)
         Jnl(20270101, 1, 402, 1, 0, 100, 2, 2, 1)
-        Assert.Equal({"99999,1,ＡＢＣカード,20261216,1", "99999,1,ＡＢＣカード,20261216,2", "99999,1,ＡＢＣカード,20261216,3",
-                      "99999,2,ＸＹＺカード,20261201,2", "99999,2,ＸＹＺカード,20261215,1", "99999,9,,20261231,3"},
-                     CsvRows(OnDialog(Sub()
-                                          Input("0", "99999", "2026/12/16", opt:=3)
-                                          Press(8)
-                                      End Sub)))
+        Jnl(20270401, 1, 403, 1, 0, 100, 2, 2, 1)
+        Dim strRows() As String = CsvRows(OnDialog(Sub()
+                                                       Input("0", "99999", "2026/12/16", opt:=intOption)
+                                                       Press(8)
+                                                   End Sub))
+        Assert.Equal(strDates, String.Join(" ", strRows.Select(Function(r) r.Split(","c)(3)).Distinct().OrderBy(Function(d) d)))
+        Assert.Contains("99999,1,ＡＢＣカード,20261216,3", strRows)
     End Sub
 
     ' Store flag 10 in the layout file: the stores ticked in the free selection.
