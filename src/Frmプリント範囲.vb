@@ -155,8 +155,8 @@ Namespace Frmプリント範囲
         Private Sub mFrmプリント範囲_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
             glngIni担当者 = CLng(Val(gobjCommDB.Xml初期設定.Xml担当者))
             gcntFP = CntFP      '帳票の進捗もこのパネルに
-            subMaster_Get(gdtbTenpo, "SELECT TENPO, NAME AS NM FROM TENPO WHERE KAISYA = :KAISYA ORDER BY TENPO")
-            subMaster_Get(gdtbBumon, "SELECT BUMON, NAME AS NM FROM BUMON WHERE KAISYA = :KAISYA ORDER BY BUMON")
+            gdtbTenpo = fncMaster_Get("SELECT TENPO, NAME AS NM FROM TENPO WHERE KAISYA = :KAISYA ORDER BY TENPO")
+            gdtbBumon = fncMaster_Get("SELECT BUMON, NAME AS NM FROM BUMON WHERE KAISYA = :KAISYA ORDER BY BUMON")
             'Monoでは枠の分だけ小さくなるため表示前に再設定
             Me.ClientSize = New Size(1016, 688)
             subLayout()
@@ -169,16 +169,11 @@ Namespace Frmプリント範囲
         End Sub
 
         'コード(主キー)と名称(NM)
-        Private Sub subMaster_Get(ByVal dtb As DataTable, ByVal strSQL As String)
-            Using cmd As New OracleClient.OracleCommand(strSQL, mcnnMate)
-                cmd.Parameters.AddWithValue("KAISYA", gintIni会社)
-                Using dad As New OracleClient.OracleDataAdapter(cmd)
-                    dtb.Clear()
-                    dad.Fill(dtb)
-                End Using
-            End Using
+        Private Function fncMaster_Get(ByVal strSQL As String) As DataTable
+            Dim dtb As DataTable = clsMASTER.mclsMASTER.fncTable_Get(mcnnMate, strSQL, "KAISYA", gintIni会社)
             dtb.PrimaryKey = {dtb.Columns(0)}
-        End Sub
+            Return dtb
+        End Function
 
         ' Flag 1の項目をPosX/PosYに、Toは ToTxtFlag 1の時だけ
         Private Sub subLayout()
@@ -401,18 +396,15 @@ Namespace Frmプリント範囲
         ' 担当者マスタにある番号だけ受け付ける
         Private Sub sub担当者変更()
             If gobjPassWord.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
-            Using cmd As New OracleClient.OracleCommand("SELECT COUNT(*) FROM TANTO WHERE KAISYA = :KAISYA AND TANTO = :TANTO", mcnnMate)
-                cmd.Parameters.AddWithValue("KAISYA", gintIni会社)
-                cmd.Parameters.AddWithValue("TANTO", gobjPassWord.mlng担当者)
-                If CLng(cmd.ExecuteScalar()) = 0 Then
-                    CntFP.mcntFPstrMsg = "担当者番号が登録されていません。"
-                Else
-                    glngIni担当者 = gobjPassWord.mlng担当者
-                    CntHP.mcntHP_NAME(8) = Format(glngIni担当者, "00000")
-                    CntHP.mcntHP_Disp()
-                    CntFP.mcntFPstrMsg = ""
-                End If
-            End Using
+            If clsMASTER.mclsMASTER.fncRow_Get(mcnnMate, "SELECT TANTO FROM TANTO WHERE KAISYA = :KAISYA AND TANTO = :TANTO",
+                                               "KAISYA", gintIni会社, "TANTO", gobjPassWord.mlng担当者) Is Nothing Then
+                CntFP.mcntFPstrMsg = "担当者番号が登録されていません。"
+            Else
+                glngIni担当者 = gobjPassWord.mlng担当者
+                CntHP.mcntHP_NAME(8) = Format(glngIni担当者, "00000")
+                CntHP.mcntHP_Disp()
+                CntFP.mcntFPstrMsg = ""
+            End If
             CntFP.cntsubFP_Disp(5)
         End Sub
 #End Region

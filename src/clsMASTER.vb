@@ -4,14 +4,20 @@ Namespace clsMASTER
         Public mcnnMate As OracleClient.OracleConnection
         Public mobjcommDB As clsCommDB.mclsCommDB
 
-        ' The first row of strSql, Nothing when none. objPrm: name, value, name, value, ...
-        Friend Shared Function fncRow_Get(ByVal cnn As OracleClient.OracleConnection, ByVal strSql As String, ByVal ParamArray objPrm() As Object) As DataRow
+        ' The rows of strSql. objPrm: name, value, name, value, ...
+        Friend Shared Function fncTable_Get(ByVal cnn As OracleClient.OracleConnection, ByVal strSql As String, ByVal ParamArray objPrm() As Object) As DataTable
             Dim cmd As New OracleClient.OracleCommand(strSql, cnn)
             Dim dtb As New DataTable
             For i As Integer = 0 To objPrm.Length - 2 Step 2
                 cmd.Parameters.AddWithValue(objPrm(i), objPrm(i + 1))
             Next
             Call New OracleClient.OracleDataAdapter(cmd).Fill(dtb)
+            Return dtb
+        End Function
+
+        ' The first row of strSql, Nothing when none
+        Friend Shared Function fncRow_Get(ByVal cnn As OracleClient.OracleConnection, ByVal strSql As String, ByVal ParamArray objPrm() As Object) As DataRow
+            Dim dtb As DataTable = fncTable_Get(cnn, strSql, objPrm)
             If dtb.Rows.Count = 0 Then Return Nothing
             Return dtb.Rows(0)
         End Function
