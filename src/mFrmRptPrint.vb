@@ -16,7 +16,8 @@ Public Class mFrmRptPrint
                     rpt.Document.Printer.PrinterName = gstrPrinterNm
                 End If
                 rpt.Document.Print()
-                Me.Close()
+                'Load 中の Close は窓マネージャ下で無視されるため、表示後に ShowDialog を終える
+                Me.BeginInvoke(New MethodInvoker(Sub() Me.DialogResult = DialogResult.OK))
                 Exit Sub
             Case 3  'PDF
                 Dim objPdf As New PdfExport
