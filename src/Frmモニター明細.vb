@@ -48,13 +48,18 @@ Namespace Frmモニター明細
         End Sub
 
         Private Sub sub抽出実行()
+            Dim res As DialogResult = DialogResult.OK
             Try
                 pbr抽出.Value = 1
                 Me.Refresh()
                 subデータ取得()
                 pbr抽出.Value = 2
+            Catch ex As Exception
+                '読めなかった時は該当なしとせずに知らせる
+                MsgBox("データを抽出できませんでした。" & vbCrLf & ex.Message)
+                res = DialogResult.Abort
             Finally
-                Me.DialogResult = DialogResult.OK
+                Me.DialogResult = res
             End Try
         End Sub
 

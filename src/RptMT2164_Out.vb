@@ -711,11 +711,11 @@ Public Class RptMT2164_Out
                             dtbrow("POSY") = .gudt項目Data(i).mintPosY '【出力位置**】
                             dtbrow("NAME") = Replace(.gudt項目Data(i).mstrName, "*", "") '【項目名(帳票見出し)】
                             dtbrow("FROM") = gFrmプリント範囲.txt日付From.Text
-                            ' The date To part is taken only when its text box is visible;
-                            ' otherwise only the From date prints.
+                            ' The date To part is taken and printed whenever its text box is visible
+                            ' (期間指定), whatever the layout's ToTxtFlag; otherwise only the From date prints.
                             If gFrmプリント範囲.txt日付To.Visible = True Then
                                 dtbrow("TO") = gFrmプリント範囲.txt日付To.Text
-                                dtbrow("TOFLAG") = .gudt項目Data(i).mintToTxtFlag
+                                dtbrow("TOFLAG") = 1
                             End If
 
                             dtbTitle.Rows.Add(dtbrow)

@@ -415,6 +415,7 @@ Public Class mFrmMT2164
             .gudtチェックボックス項目Data(2).mblnchkNm1_Chk = True
             ' This blocks until the dialog closes. Close then ends Application.Run.
             .ShowDialog()
+            glngIni担当者 = .glngIni担当者     '×で閉じた時も担当者を保存する
             Enabled = True      'Mono: a disabled form ignores Close
             Close()
         End With
@@ -1603,11 +1604,11 @@ Public Class mFrmMT2164
             .gPara基本(28).lngFrom = 2
             .gPara基本(28).lngTo = 2
             '取得してからSORT
-            If Fncﾃﾞｰﾀ取得_Go() = True Then  '->True returnでくる
+            If Fncﾃﾞｰﾀ取得_Go() = True Then  '->読込エラーは False
                 Call subdtbData_To_dtbMain_Syori()
 
             Else
-                blnFindNextError = False        '未使用で
+                blnFindNextError = False        '読込エラー
             End If
         End With
 
@@ -1633,7 +1634,7 @@ Public Class mFrmMT2164
             .gPara取得T(15).blnGetFlag = True       '取得基本項目ON
             .gPara取得T(18).blnGetFlag = True       '取得基本項目ON
 
-            .ShowDialog()
+            blnFindNextError = (.ShowDialog() = DialogResult.OK)    '読込エラーは該当なしとしない
         End With
 
         Return blnFindNextError
@@ -1818,11 +1819,13 @@ Public Class mFrmMT2164
                             gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
                             gFrmプリント範囲.CntFP.Refresh()        'ADD 2015.03.15
 
-                            FClass.ShowDialog()
+                            intStatus = FClass.ShowDialog()
                             FClass = Nothing
 
                             With gobjCommDB
-                                If .FncGET_MSG(25, 25) = True Then      '（ＰＤＦ出力終了）
+                                If intStatus <> DialogResult.OK Then        '印字できなかった
+                                    gFrmプリント範囲.CntFP.mcntFPstrMsg = ""
+                                ElseIf .FncGET_MSG(25, 25) = True Then      '（ＰＤＦ出力終了）
                                     gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                                 Else
                                 End If

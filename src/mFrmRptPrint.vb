@@ -12,12 +12,19 @@ Public Class mFrmRptPrint
 
         Select Case gintPrintType
             Case 2  '即印字
-                If gstrPrinterNm <> "" Then
-                    rpt.Document.Printer.PrinterName = gstrPrinterNm
-                End If
-                rpt.Document.Print()
+                Dim res As DialogResult = DialogResult.OK
+                Try
+                    If gstrPrinterNm <> "" Then
+                        rpt.Document.Printer.PrinterName = gstrPrinterNm
+                    End If
+                    rpt.Document.Print()
+                Catch ex As Exception
+                    '選んだプリンターが外された等: 知らせて、印字済みとしない
+                    MsgBox("印字できませんでした。" & vbCrLf & "プリンター: " & gstrPrinterNm & vbCrLf & ex.Message)
+                    res = DialogResult.Abort
+                End Try
                 'Load 中の Close は窓マネージャ下で無視されるため、表示後に ShowDialog を終える
-                Me.BeginInvoke(New MethodInvoker(Sub() Me.DialogResult = DialogResult.OK))
+                Me.BeginInvoke(New MethodInvoker(Sub() Me.DialogResult = res))
                 Exit Sub
             Case 3  'PDF
                 Dim objPdf As New PdfExport

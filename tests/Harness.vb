@@ -59,6 +59,11 @@ Friend Module Harness
         Return Dlg().CntFP.mcntFPstrMsg
     End Function
 
+    ' The text of a message box.
+    Friend Function MsgText(f As Form) As String
+        Return f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)
+    End Function
+
     ' A fresh database from the shipped SQL, the common settings pointing at it, and no layout file.
     Friend Sub Prepare(Optional setting As Action(Of clsCommDB.mclsCommDB) = Nothing)
         Directory.CreateDirectory(WorkDir)
@@ -196,8 +201,9 @@ Friend Module Harness
                 tm.Stop()
             End Sub)
         th.SetApartmentState(ApartmentState.STA)
+        th.IsBackground = True
         th.Start()
-        th.Join()
+        If Not th.Join(TimeSpan.FromMinutes(2)) Then Throw New TimeoutException("the program hangs at step " & intI)
         If err IsNot Nothing Then Throw New Exception("step " & intI, err)
         Assert.Equal(steps.Length, intI)
     End Sub

@@ -95,7 +95,7 @@ Public Class JobTests
         Assert.Contains("店舗:|店舗合計", strDetail(2))
         Assert.Contains("|1|ＡＢＣカード|1,500|2|", strDetail(2))
         Assert.Contains("|2|ＸＹＺカード|2,000|1|店舗計|3,500", strDetail(2))
-        Assert.Contains("店舗コード:|基準年月:|基準日付:|～|1|2|2026/12|2026/12/15|期間指定      期間指定", strDetail(0))
+        Assert.Contains("店舗コード:|基準年月:|基準日付:|～|～|1|2|2026/12|2026/12/15|2026/12/16|期間指定      期間指定", strDetail(0))
         ' Without 明細を印字する only the totals; the period option 3 is printed.
         Assert.DoesNotContain("山田太郎", String.Join("|", strSum))
         Assert.Contains("1|ＡＢＣカード|1,500|2|2|ＸＹＺカード|2,000|1|店舗計|3,500", strSum(2))
@@ -146,6 +146,16 @@ Public Class JobTests
                          Press(1)
                      End Sub))
         Assert.Equal("PDF,PDF", strPrinter)
+        ' A printer chosen and then removed: F6 says so and the program goes on.
+        File.WriteAllText(LayoutFile, File.ReadAllText(LayoutFile, Sjis).Replace(">PDF<", ">GONE<"), Sjis)
+        Dim strFail As String = ""
+        Run(OnDialog(Sub() Press(6)), Answer("MessageBox", True, Sub(f) strFail = MsgText(f)),
+            OnDialog(Sub()
+                         strFail &= "|" & Msg()
+                         Press(1)
+                     End Sub))
+        Assert.StartsWith("印字できませんでした。", strFail)
+        Assert.EndsWith("|", strFail)
         Dim deadline As Date = Now.AddSeconds(60)
         Do While Directory.GetFiles(strOut).Length = intBefore AndAlso Now < deadline
             Threading.Thread.Sleep(500)
@@ -177,11 +187,13 @@ Public Class JobTests
         Assert.Equal("担当者番号が登録されていません。", strMsg)
         Assert.Equal("00042", strHead)
         Assert.Equal("00042", Settings().Xml初期設定.Xml担当者)
+        Exec("INSERT INTO TANTO VALUES (1, 7, '山田')")
         Run(OnDialog(Sub()
                          strHead = Dlg().CntHP.mcntHP_NAME(8)
-                         Press(1)
-                     End Sub))
+                         Press(13)
+                     End Sub), enter("7"), OnDialog(Sub() Dlg().Close()))
         Assert.Equal("00042", strHead)
+        Assert.Equal("00007", Settings().Xml初期設定.Xml担当者)
     End Sub
 
     ' A bad box blocks output with message 17; F3 puts the first values back and output goes on.
@@ -201,16 +213,18 @@ Public Class JobTests
                          Dlg().txt日付From.Text = "20261216"
                          Press(5)
                      End Sub),
-            Answer("MessageBox", True, Sub(f) strNoData = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or
-                                                                        Reflection.BindingFlags.NonPublic).GetValue(f)),
+            Answer("MessageBox", True, Sub(f) strNoData = MsgText(f)),
             OnDialog(Sub()
                          strAfter &= Dlg().txt日付From.Text
-                         Press(1)
-                     End Sub))
+                         Exec("ALTER TABLE CARD_JNL RENAME TO CARD_JNL_X")
+                         Press(5)
+                     End Sub),
+            Answer("MessageBox", True, Sub(f) strNoData &= "|" & MsgText(f)),
+            OnDialog(Sub() Press(1)))
         Assert.Equal("店舗を設定してください。　０－９９９９９", strMemo)
         Assert.Equal("入力エラーがあります。エラーの項目を訂正してください。", strMsg17)
         Assert.Equal("0False2026/12/16", strAfter)
-        Assert.Equal("該当するデータがありません。", strNoData)
+        Assert.StartsWith("該当するデータがありません。|データを抽出できませんでした。", strNoData)
     End Sub
 
 End Class
