@@ -1546,7 +1546,7 @@ Public Class mFrmMT2164
         Dim blnFindNextError As Boolean = True
         With gFrmモニター明細
             .subPara_new()
-            .gintBaraType = 0           'データ１件取得
+            .gintBaraType = C_基本      'データ１件取得
             .gintTABLE = 34             '取得テーブルの指定
             .gblnGet合計 = True
             .gblnSort = False          ''編集でＳＯＲＴ
@@ -1772,7 +1772,7 @@ Public Class mFrmMT2164
             .CntFP.cntsubFP_Disp(5)
 
             Select Case e
-                Case 17
+                Case C_F設定
 
                     FClass3 = New FrmMT2164_設定
                     FClass3.ShowDialog()   ' '選択画面
@@ -1783,11 +1783,11 @@ Public Class mFrmMT2164
 
                 ' The operator entered in the dialog is copied back so FormClosed saves it. The
                 ' dialog is closed first, then this form.
-                Case 1
+                Case C_F終了
                     glngIni担当者 = .glngIni担当者
                     .Close()
                     Me.Close()
-                Case 5
+                Case C_F印刷
                     If fnc実行条件チェック() = True Then
                         If Fncデータ取得実行() = True Then
                             'Table Set
@@ -1801,7 +1801,7 @@ Public Class mFrmMT2164
                         End If
                     End If
                     Exit Select
-                Case 6
+                Case C_F即印刷
                     If fnc実行条件チェック() = True Then
                         If Fncデータ取得実行() = True Then
                             'Ver5.12.00 (2018.05.28) 即印字対応 Start
@@ -1834,7 +1834,7 @@ Public Class mFrmMT2164
                             'Ver5.12.00 (2018.05.28) 即印字対応 End
                         End If
                     End If
-                Case 7 'PDF (合併)
+                Case C_FＰＤＦ 'PDF (合併)
                     If fnc実行条件チェック() = True Then
                         If Fncデータ取得実行() = True Then
                             With gobjCommDB
@@ -1860,7 +1860,7 @@ Public Class mFrmMT2164
                             Call .CntFP.cntsubFP_Disp(5)
                         End If
                     End If
-                Case 8 'CSV書出処理
+                Case C_FＣＳＶ 'CSV書出処理
                     If fnc実行条件チェック() = True Then
 
 
