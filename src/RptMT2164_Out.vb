@@ -527,7 +527,7 @@ Public Class RptMT2164_Out
         '77 -------------------------------------
 
         'ラジオボックス項目設定
-        R_Count = 2
+        R_Count = C_ラジオ2
         If gudtラジオボックス項目Data(R_Count).mintFlag = 1 Then
             Me.lbl11.Visible = True
 
@@ -551,7 +551,7 @@ Public Class RptMT2164_Out
             End Select
         End If
 
-        R_Count = 1
+        R_Count = C_ラジオ1
         If gudtラジオボックス項目Data(R_Count).mintFlag = 1 Then
             Me.lbl12.Visible = True
 
@@ -575,7 +575,7 @@ Public Class RptMT2164_Out
             End Select
         End If
 
-        R_Count = 3
+        R_Count = C_ラジオ3
         If gudtラジオボックス項目Data(R_Count).mintFlag = 1 Then
             Me.lbl13.Visible = True
 
@@ -600,7 +600,7 @@ Public Class RptMT2164_Out
         End If
 
         'ヘッダー項目部分タイトル名称取得
-        R_Count = 1
+        R_Count = C_ヘッダー1
         With gudt帳票ヘッダー項目Data(R_Count)
             Me.lblH00.Text = .mstrHeaderNm1
             Me.lblH01.Text = .mstrHeaderNm2
@@ -651,10 +651,10 @@ Public Class RptMT2164_Out
         ' alone.
         Dim i As Integer
 
-        For i = 1 To 23
+        For i = C_店舗 To C_年月日４
             With gFrmプリント範囲 '新項目
                 Select Case i
-                    Case 1
+                    Case C_店舗
                         ' The store range is listed when its flag is 1, or when a single store is
                         ' processed (a code other than 99999).
                         If .gudt項目Data(i).mintFlag = 1 Or gintIni処理店舗 <> 99999 Then
@@ -688,7 +688,7 @@ Public Class RptMT2164_Out
 
                             dtbTitle.Rows.Add(dtbrow)
                         End If
-                    Case 2
+                    Case C_年月
                         ' Year-month is listed whenever its label is visible on the range form,
                         ' whatever its flag.
                         If gFrmプリント範囲.lbl年月.Visible = True Then '2011.01.24 Visibleの場合のみ処理を行う
@@ -703,7 +703,7 @@ Public Class RptMT2164_Out
 
                             dtbTitle.Rows.Add(dtbrow)
                         End If
-                    Case 3
+                    Case C_日付
                         If .gudt項目Data(i).mintFlag = 1 Then
                             intJ = intJ + 1
                             dtbrow = dtbTitle.NewRow
@@ -720,7 +720,7 @@ Public Class RptMT2164_Out
 
                             dtbTitle.Rows.Add(dtbrow)
                         End If
-                    Case 4
+                    Case C_大分
                         If .gudt項目Data(i).mintFlag = 1 Then
                             intJ = intJ + 1
                             dtbrow = dtbTitle.NewRow
@@ -733,7 +733,7 @@ Public Class RptMT2164_Out
 
                             dtbTitle.Rows.Add(dtbrow)
                         End If
-                    Case 5
+                    Case C_分類
                         If .gudt項目Data(i).mintFlag = 1 Then
                             intJ = intJ + 1
                             dtbrow = dtbTitle.NewRow
@@ -746,7 +746,7 @@ Public Class RptMT2164_Out
 
                             dtbTitle.Rows.Add(dtbrow)
                         End If
-                    Case 6
+                    Case C_部門
                         If .gudt項目Data(i).mintFlag = 1 Then
                             intJ = intJ + 1
                             dtbrow = dtbTitle.NewRow
@@ -774,7 +774,7 @@ Public Class RptMT2164_Out
 
                             dtbTitle.Rows.Add(dtbrow)
                         End If
-                    Case 7
+                    Case C_仕入先
                         If .gudt項目Data(i).mintFlag = 1 Then
                             intJ = intJ + 1
                             dtbrow = dtbTitle.NewRow
@@ -801,7 +801,7 @@ Public Class RptMT2164_Out
 
                             dtbTitle.Rows.Add(dtbrow)
                         End If
-                    Case 8
+                    Case C_メーカー
                         If .gudt項目Data(i).mintFlag = 1 Then
                             intJ = intJ + 1
                             dtbrow = dtbTitle.NewRow
@@ -827,7 +827,7 @@ Public Class RptMT2164_Out
 
                             dtbTitle.Rows.Add(dtbrow)
                         End If
-                    Case 9
+                    Case C_商品
                         If .gudt項目Data(i).mintFlag = 1 Then
                             intJ = intJ + 1
                             dtbrow = dtbTitle.NewRow
@@ -840,7 +840,7 @@ Public Class RptMT2164_Out
 
                             dtbTitle.Rows.Add(dtbrow)
                         End If
-                    Case 10
+                    Case C_得意先
                         If .gudt項目Data(i).mintFlag = 1 Then
                             intJ = intJ + 1
                             dtbrow = dtbTitle.NewRow
@@ -853,7 +853,7 @@ Public Class RptMT2164_Out
 
                             dtbTitle.Rows.Add(dtbrow)
                         End If
-                    Case 11
+                    Case C_担当者
                         If .gudt項目Data(i).mintFlag = 1 Then
                             intJ = intJ + 1
                             dtbrow = dtbTitle.NewRow
@@ -866,7 +866,7 @@ Public Class RptMT2164_Out
 
                             dtbTitle.Rows.Add(dtbrow)
                         End If
-                    Case 12
+                    Case C_クラス
                         If .gudt項目Data(i).mintFlag = 1 Then
                             intJ = intJ + 1
                             dtbrow = dtbTitle.NewRow
@@ -879,7 +879,7 @@ Public Class RptMT2164_Out
 
                             dtbTitle.Rows.Add(dtbrow)
                         End If
-                    Case 13
+                    Case C_委託
                         If .gudt項目Data(i).mintFlag = 1 Then
                             intJ = intJ + 1
                             dtbrow = dtbTitle.NewRow
@@ -892,7 +892,7 @@ Public Class RptMT2164_Out
 
                             dtbTitle.Rows.Add(dtbrow)
                         End If
-                    Case 14
+                    Case C_レポート
                         If .gudt項目Data(i).mintFlag = 1 Then
                             intJ = intJ + 1
                             dtbrow = dtbTitle.NewRow
@@ -904,7 +904,7 @@ Public Class RptMT2164_Out
 
                             dtbTitle.Rows.Add(dtbrow)
                         End If
-                    Case 15
+                    Case C_レジ
                         If .gudt項目Data(i).mintFlag = 1 Then
                             intJ = intJ + 1
                             dtbrow = dtbTitle.NewRow
@@ -916,7 +916,7 @@ Public Class RptMT2164_Out
 
                             dtbTitle.Rows.Add(dtbrow)
                         End If
-                    Case 16
+                    Case C_品番
                         If .gudt項目Data(i).mintFlag = 1 Then
                             intJ = intJ + 1
                             dtbrow = dtbTitle.NewRow
@@ -928,7 +928,7 @@ Public Class RptMT2164_Out
 
                             dtbTitle.Rows.Add(dtbrow)
                         End If
-                    Case 17
+                    Case C_カラー
                         If .gudt項目Data(i).mintFlag = 1 Then
                             intJ = intJ + 1
                             dtbrow = dtbTitle.NewRow
@@ -940,7 +940,7 @@ Public Class RptMT2164_Out
 
                             dtbTitle.Rows.Add(dtbrow)
                         End If
-                    Case 18
+                    Case C_サイズ
                         If .gudt項目Data(i).mintFlag = 1 Then
                             intJ = intJ + 1
                             dtbrow = dtbTitle.NewRow
@@ -952,7 +952,7 @@ Public Class RptMT2164_Out
 
                             dtbTitle.Rows.Add(dtbrow)
                         End If
-                    Case 19
+                    Case C_季節
                         If .gudt項目Data(i).mintFlag = 1 Then
                             intJ = intJ + 1
                             dtbrow = dtbTitle.NewRow
@@ -976,7 +976,7 @@ Public Class RptMT2164_Out
 
                             dtbTitle.Rows.Add(dtbrow)
                         End If
-                    Case 20
+                    Case C_年月日
                         If .gudt項目Data(i).mintFlag = 1 Then
                             intJ = intJ + 1
                             dtbrow = dtbTitle.NewRow
@@ -989,7 +989,7 @@ Public Class RptMT2164_Out
 
                             dtbTitle.Rows.Add(dtbrow)
                         End If
-                    Case 21
+                    Case C_年月日２
                         If .gudt項目Data(i).mintFlag = 1 Then
                             intJ = intJ + 1
                             dtbrow = dtbTitle.NewRow
@@ -1002,7 +1002,7 @@ Public Class RptMT2164_Out
 
                             dtbTitle.Rows.Add(dtbrow)
                         End If
-                    Case 22
+                    Case C_年月日３
                         If .gudt項目Data(i).mintFlag = 1 Then
                             intJ = intJ + 1
                             dtbrow = dtbTitle.NewRow
@@ -1015,7 +1015,7 @@ Public Class RptMT2164_Out
 
                             dtbTitle.Rows.Add(dtbrow)
                         End If
-                    Case 23
+                    Case C_年月日４
                         If .gudt項目Data(i).mintFlag = 1 Then
                             intJ = intJ + 1
                             dtbrow = dtbTitle.NewRow

@@ -406,13 +406,13 @@ Public Class mFrmMT2164
             ' In all-store mode the 店舗合計 box starts checked, otherwise the individual-store box
             ' does. These map to gblnAllTenpo and gblnItemTenpo.
             If gintIni処理店舗 = 99999 Then
-                .gudtチェックボックス項目Data(1).mblnchkNm1_Chk = False
-                .gudtチェックボックス項目Data(1).mblnchkNm2_Chk = True
+                .gudtチェックボックス項目Data(C_チェック1).mblnchkNm1_Chk = False
+                .gudtチェックボックス項目Data(C_チェック1).mblnchkNm2_Chk = True
             Else
-                .gudtチェックボックス項目Data(1).mblnchkNm1_Chk = True
-                .gudtチェックボックス項目Data(1).mblnchkNm2_Chk = False
+                .gudtチェックボックス項目Data(C_チェック1).mblnchkNm1_Chk = True
+                .gudtチェックボックス項目Data(C_チェック1).mblnchkNm2_Chk = False
             End If
-            .gudtチェックボックス項目Data(2).mblnchkNm1_Chk = True
+            .gudtチェックボックス項目Data(C_チェック2).mblnchkNm1_Chk = True
             ' This blocks until the dialog closes. Close then ends Application.Run.
             .ShowDialog()
             glngIni担当者 = .glngIni担当者     '×で閉じた時も担当者を保存する
@@ -429,7 +429,7 @@ Public Class mFrmMT2164
     Private Sub subCommand_処理()
         With gFrmプリント範囲
             Dim intI As Integer
-            intI = 2                '2:ラジオボックス
+            intI = C_ラジオ2        '2:ラジオボックス
             If .gudtラジオボックス項目Data(intI).mintFlag = 1 Then     '使用時
                 ' Comparing a String to Nothing is also true for "", so an empty first argument
                 ' takes this branch.
@@ -729,71 +729,71 @@ Public Class mFrmMT2164
         strData = Split(mXml画面定義.Xmlタイトル, ",")
         Call sub各項目定義変換処理(strData, 0)
         strData = Split(mXml画面定義.Xml店舗, ",")
-        Call sub各項目定義変換処理(strData, 1)
+        Call sub各項目定義変換処理(strData, C_店舗)
         strData = Split(mXml画面定義.Xml年月, ",")
-        Call sub各項目定義変換処理(strData, 2)
+        Call sub各項目定義変換処理(strData, C_年月)
         strData = Split(mXml画面定義.Xml日付, ",")
-        Call sub各項目定義変換処理(strData, 3)
+        Call sub各項目定義変換処理(strData, C_日付)
         strData = Split(mXml画面定義.Xml大分類, ",")
-        Call sub各項目定義変換処理(strData, 4)
+        Call sub各項目定義変換処理(strData, C_大分)
         strData = Split(mXml画面定義.Xml分類, ",")
-        Call sub各項目定義変換処理(strData, 5)
+        Call sub各項目定義変換処理(strData, C_分類)
         strData = Split(mXml画面定義.Xml部門, ",")
-        Call sub各項目定義変換処理(strData, 6)
+        Call sub各項目定義変換処理(strData, C_部門)
         strData = Split(mXml画面定義.Xml仕入先, ",")
-        Call sub各項目定義変換処理(strData, 7)
+        Call sub各項目定義変換処理(strData, C_仕入先)
         strData = Split(mXml画面定義.Xmlメーカー, ",")
-        Call sub各項目定義変換処理(strData, 8)
+        Call sub各項目定義変換処理(strData, C_メーカー)
         strData = Split(mXml画面定義.Xml商品, ",")
-        Call sub各項目定義変換処理(strData, 9)
+        Call sub各項目定義変換処理(strData, C_商品)
         strData = Split(mXml画面定義.Xml得意先, ",")
-        Call sub各項目定義変換処理(strData, 10)
+        Call sub各項目定義変換処理(strData, C_得意先)
         strData = Split(mXml画面定義.Xml担当者, ",")
-        Call sub各項目定義変換処理(strData, 11)
+        Call sub各項目定義変換処理(strData, C_担当者)
         strData = Split(mXml画面定義.Xmlクラス, ",")
-        Call sub各項目定義変換処理(strData, 12)
+        Call sub各項目定義変換処理(strData, C_クラス)
         strData = Split(mXml画面定義.Xml委託, ",")
-        Call sub各項目定義変換処理(strData, 13)
+        Call sub各項目定義変換処理(strData, C_委託)
         strData = Split(mXml画面定義.Xmlレポート, ",")
-        Call sub各項目定義変換処理(strData, 14)
+        Call sub各項目定義変換処理(strData, C_レポート)
         strData = Split(mXml画面定義.Xmlレジ, ",")
-        Call sub各項目定義変換処理(strData, 15)
+        Call sub各項目定義変換処理(strData, C_レジ)
         strData = Split(mXml画面定義.Xml品番, ",")
-        Call sub各項目定義変換処理(strData, 16)
+        Call sub各項目定義変換処理(strData, C_品番)
         strData = Split(mXml画面定義.Xmlカラー, ",")
-        Call sub各項目定義変換処理(strData, 17)
+        Call sub各項目定義変換処理(strData, C_カラー)
         strData = Split(mXml画面定義.Xmlサイズ, ",")
-        Call sub各項目定義変換処理(strData, 18)
+        Call sub各項目定義変換処理(strData, C_サイズ)
         strData = Split(mXml画面定義.Xml季節, ",")
-        Call sub各項目定義変換処理(strData, 19)
+        Call sub各項目定義変換処理(strData, C_季節)
         strData = Split(mXml画面定義.Xml年月日, ",")
-        Call sub各項目定義変換処理(strData, 20)
+        Call sub各項目定義変換処理(strData, C_年月日)
         strData = Split(mXml画面定義.Xml年月日２, ",")
-        Call sub各項目定義変換処理(strData, 21)
+        Call sub各項目定義変換処理(strData, C_年月日２)
         strData = Split(mXml画面定義.Xml年月日３, ",")
-        Call sub各項目定義変換処理(strData, 22)
+        Call sub各項目定義変換処理(strData, C_年月日３)
         strData = Split(mXml画面定義.Xml年月日４, ",")
-        Call sub各項目定義変換処理(strData, 23)
+        Call sub各項目定義変換処理(strData, C_年月日４)
 
         strData = Split(mXml画面定義.Xmlチェック1, ",")
-        Call subチェックボックス定義変換処理(strData, 1)
+        Call subチェックボックス定義変換処理(strData, C_チェック1)
         strData = Split(mXml画面定義.Xmlチェック2, ",")
-        Call subチェックボックス定義変換処理(strData, 2)
+        Call subチェックボックス定義変換処理(strData, C_チェック2)
         strData = Split(mXml画面定義.Xmlラジオ1, ",")
-        Call subラジオボックス定義変換処理(strData, 1)
+        Call subラジオボックス定義変換処理(strData, C_ラジオ1)
         strData = Split(mXml画面定義.Xmlラジオ2, ",")
-        Call subラジオボックス定義変換処理(strData, 2)
+        Call subラジオボックス定義変換処理(strData, C_ラジオ2)
         strData = Split(mXml画面定義.Xmlラジオ3, ",")
-        Call subラジオボックス定義変換処理(strData, 3)
+        Call subラジオボックス定義変換処理(strData, C_ラジオ3)
         'PDF用帳票定義
         strData = Split(mXml画面定義.Xml帳票ヘッダーA, ",")
-        Call sub帳票ヘッダー項目定義変換処理(strData, 1)
+        Call sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー1)
         strData = Split(mXml画面定義.Xml帳票ヘッダーB, ",")
-        Call sub帳票ヘッダー項目定義変換処理(strData, 2)
+        Call sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー2)
         strData = Split(mXml画面定義.Xml帳票ヘッダーC, ",")
-        Call sub帳票ヘッダー項目定義変換処理(strData, 3)
+        Call sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー3)
         strData = Split(mXml画面定義.Xml帳票ヘッダーD, ",")
-        Call sub帳票ヘッダー項目定義変換処理(strData, 4)
+        Call sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー4)
         gstrPrinterNm = mXml画面定義.Xmlプリンター
         'プリンタ選択設定（13.04.08）
         strData = Split(mstrCommand, ",")
@@ -926,7 +926,7 @@ Public Class mFrmMT2164
         Else
             gudt項目Data(i).mintToTxtFlag = 0
         End If
-        If intI = 16 Then
+        If intI = C_品番 Then
             gudt項目Data(i).mstrInitFrom = strData(13)
             gudt項目Data(i).mstrInitTo = strData(14).Trim 'Ver2.20.00 2015.01.09
         Else
@@ -1034,7 +1034,7 @@ Public Class mFrmMT2164
         With gFrmプリント範囲
             '単独処理の為、開始店舗表示
             If gintIni処理店舗 = 99999 Then
-                If .gudt項目Data(1).mintFlag = 1 Then
+                If .gudt項目Data(C_店舗).mintFlag = 1 Then
                     .txt店舗From.Focus()
                 Else
                     .txt年月日From.Focus()
@@ -1555,11 +1555,11 @@ Public Class mFrmMT2164
             .gPara基本(18).lngFrom = 1
             .gPara基本(18).lngTo = 2
             'ＤＴＢＬ集計対象
-            If gudt項目Data(1).mintFlag = 0 Then
+            If gudt項目Data(C_店舗).mintFlag = 0 Then
             Else
                 If gintIni処理店舗 = 99999 Then
-                    If gudt項目Data(1).mintFlag = 10 _
-                        Or gudt項目Data(1).mintFlag = 11 Then
+                    If gudt項目Data(C_店舗).mintFlag = 10 _
+                        Or gudt項目Data(C_店舗).mintFlag = 11 Then
                         Call sub店舗_範囲_To_集計()
                     ElseIf CLng(gFrmプリント範囲.txt店舗From.Text) = 0 And CLng(gFrmプリント範囲.txt店舗To.Text) >= 99999 Then
                         .gPara基本(3).blnWhereFlag = False
