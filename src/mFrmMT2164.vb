@@ -1257,14 +1257,14 @@ Public Class mFrmMT2164
     ''' successfully, and any failure makes the whole export skip the rows.
     ''' </summary>
     Private Function fncCSV_Write_Head() As Boolean
-        Dim blnFindNextError As Boolean
+        Dim blnRtn As Boolean
         Dim strData As String
         strData = Replace(Replace(gHeaderTitle, "　", ""), " ", "") & "(" & gstrPGMID & ")" & vbCrLf
         If gobjCommDB.pfcCSV_Write_Item(gstrPGMID, False, strData) = True Then
             If fncCSV_Write_Title() = True Then
-                blnFindNextError = True
+                blnRtn = True
             Else
-                blnFindNextError = False
+                blnRtn = False
             End If
         Else
             With gobjCommDB
@@ -1273,21 +1273,21 @@ Public Class mFrmMT2164
                 Else
                 End If
             End With
-            blnFindNextError = False
+            blnRtn = False
         End If
-        Return blnFindNextError
+        Return blnRtn
     End Function
 
     Private Function fncCSV_Write_Title() As Boolean
-        Dim blnFindNextError As Boolean
+        Dim blnRtn As Boolean
         Dim strData As String
         strData = ""
         strData = Replace(Replace(gHeaderTitle, "　", ""), " ", "") & "(" & gstrPGMID & ")" & vbCrLf
         If gobjCommDB.pfcCSV_Write_Item(gstrPGMID, False, strData) = True Then
             If fncCSV_Write_Title_Sub() = True Then
-                blnFindNextError = True
+                blnRtn = True
             Else
-                blnFindNextError = False
+                blnRtn = False
             End If
         Else
             With gobjCommDB
@@ -1296,16 +1296,16 @@ Public Class mFrmMT2164
                 Else
                 End If
             End With
-            blnFindNextError = False
+            blnRtn = False
         End If
-        Return blnFindNextError
+        Return blnRtn
     End Function
     ''' <summary>
     ''' This writes 13 captions: 店舗, 店舗名称, then header A field 1, field 1 with "名称" appended, and
     ''' fields 2 to 10. It must stay in step with the values in fncCSV_Write_Item.
     ''' </summary>
     Private Function fncCSV_Write_Title_Sub() As Boolean
-        Dim blnFindNextError As Boolean = True
+        Dim blnRtn As Boolean = True
         Dim strData As String
         Dim i As Integer
         strData = ""
@@ -1329,10 +1329,10 @@ Public Class mFrmMT2164
         strData += gudt帳票ヘッダー項目Data(i).mstrHeaderNm10 & ","
 
 
-        blnFindNextError = gobjCommDB.pfcCSV_Write_Item(gstrPGMID, True, strData)
+        blnRtn = gobjCommDB.pfcCSV_Write_Item(gstrPGMID, True, strData)
 
 
-        Return blnFindNextError
+        Return blnRtn
     End Function
     ''' <summary>
     ''' This looks up a name with main code 7, and returns "" when none is found.
@@ -1359,7 +1359,7 @@ Public Class mFrmMT2164
     ''' True.
     ''' </summary>
     Private Function fncCSV_Write_Item() As Boolean
-        Dim blnFindNextError As Boolean = True
+        Dim blnRtn As Boolean = True
         Dim Row As DataRow
         Dim strData As String
         Dim intI As Integer
@@ -1401,20 +1401,20 @@ Public Class mFrmMT2164
                     Else
                     End If
                 End With
-                blnFindNextError = False
+                blnRtn = False
                 Exit For
 
             End If
 
         Next
 
-        Return blnFindNextError
+        Return blnRtn
     End Function
     ''' <summary>
     ''' This writes one line, and shows message 20 and returns False if the write fails.
     ''' </summary>
     Private Function FncCSV_Write(ByVal strData As String) As Boolean
-        Dim blnFindNextError As Boolean = True
+        Dim blnRtn As Boolean = True
 
         If gobjCommDB.pfcCSV_Write_Item(gstrPGMID, True, strData) = True Then
 
@@ -1425,9 +1425,9 @@ Public Class mFrmMT2164
                 Else
                 End If
             End With
-            blnFindNextError = False
+            blnRtn = False
         End If
-        Return blnFindNextError
+        Return blnRtn
     End Function
 #End Region
 #Region "ＤＴＢＬ転送処理"
@@ -1543,7 +1543,7 @@ Public Class mFrmMT2164
     ''' single-store mode only the configured store is used.
     ''' </summary>
     Private Function Fncﾃﾞｰﾀ取得() As Boolean
-        Dim blnFindNextError As Boolean = True
+        Dim blnRtn As Boolean = True
         With gFrmモニター明細
             .subPara_new()
             .gintBaraType = C_基本      'データ１件取得
@@ -1608,11 +1608,11 @@ Public Class mFrmMT2164
                 Call subdtbData_To_dtbMain_Syori()
 
             Else
-                blnFindNextError = False        '読込エラー
+                blnRtn = False        '読込エラー
             End If
         End With
 
-        Return blnFindNextError
+        Return blnRtn
     End Function
 
     ''' <summary>
@@ -1620,7 +1620,7 @@ Public Class mFrmMT2164
     ''' gdtbOutTableT after it closes.
     ''' </summary>
     Private Function Fncﾃﾞｰﾀ取得_Go() As Boolean
-        Dim blnFindNextError As Boolean = True
+        Dim blnRtn As Boolean = True
 
         With gFrmモニター明細
             .gPara取得T(3).blnGetFlag = True       '取得基本項目ON
@@ -1634,10 +1634,10 @@ Public Class mFrmMT2164
             .gPara取得T(15).blnGetFlag = True       '取得基本項目ON
             .gPara取得T(18).blnGetFlag = True       '取得基本項目ON
 
-            blnFindNextError = (.ShowDialog() = DialogResult.OK)    '読込エラーは該当なしとしない
+            blnRtn = (.ShowDialog() = DialogResult.OK)    '読込エラーは該当なしとしない
         End With
 
-        Return blnFindNextError
+        Return blnRtn
 
     End Function
     ''' <summary>
@@ -1646,7 +1646,7 @@ Public Class mFrmMT2164
     ''' message 15 and returns False, so no output runs.
     ''' </summary>
     Private Function Fncデータ取得実行() As Boolean
-        Dim blnFindNextError As Boolean = True
+        Dim blnRtn As Boolean = True
         ' All key columns are Integer, so the view sorts them numerically. Stores therefore come
         ' out as 3, 12, 99999, and the 99999 total block always follows the individual stores.
         ' Within a store, rows run by credit company, date, source store, register, slip and line.
@@ -1704,8 +1704,8 @@ Public Class mFrmMT2164
             gdtbMain.Clear()
             .CntFP.mcntFPintPbar(1) = 2
             .CntFP.cntsubFP_Disp(6)
-            blnFindNextError = Fncﾃﾞｰﾀ取得()
-            If blnFindNextError = True Then
+            blnRtn = Fncﾃﾞｰﾀ取得()
+            If blnRtn = True Then
                 .CntFP.mcntFPintPbar(1) = 3
                 .CntFP.cntsubFP_Disp(6)
                 DV = gdtbMain.DefaultView
@@ -1745,12 +1745,12 @@ Public Class mFrmMT2164
 
                     .CntFP.mcntFPintPbar(1) = 0
                     .CntFP.cntsubFP_Disp(6)
-                    blnFindNextError = False        '該当なしとする
+                    blnRtn = False        '該当なしとする
                 End If
             End If
         End With
 
-        Return blnFindNextError
+        Return blnRtn
     End Function
 #End Region
 #Region "外部出力処理"
@@ -1877,7 +1877,7 @@ Public Class mFrmMT2164
     ''' case.
     ''' </summary>
     Private Function fnc実行条件チェック() As Boolean
-        Dim blnFindNextError As Boolean = True
+        Dim blnRtn As Boolean = True
         With gFrmプリント範囲
             If .mblnERR_On = True Then
                 With gobjCommDB
@@ -1887,11 +1887,11 @@ Public Class mFrmMT2164
                     End If
                 End With
                 .CntFP.cntsubFP_Disp(5)
-                blnFindNextError = False
+                blnRtn = False
             End If
         End With
 
-        Return blnFindNextError
+        Return blnRtn
     End Function
 #End Region
 
