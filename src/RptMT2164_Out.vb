@@ -359,12 +359,6 @@ Public Class RptMT2164_Out
     ''' </summary>
     Private Sub RptMT2164_Out_FetchData(ByVal sender As System.Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles Me.FetchData
 
-        Dim Tenpo_Nm As String
-        Dim J As Integer
-
-        J = 0
-
-
         ' Stops once every row has been handed out. With an empty gdtbMain the first call already
         ' ends the data, so only the page parts print.
         If mintI > mintDitailMax - 1 Then
@@ -619,29 +613,22 @@ Public Class RptMT2164_Out
     ''タイトル構造体をDATATABLEに格納
     '77 -------------------------------------
     Private Sub subdtbTilet_New_Set(ByRef dtbtitle As DataTable)
-        Dim dtbWork As DataTable
+        dtbtitle.Clear()
 
-        dtbWork = dtbtitle
-        dtbWork.Clear()
-
-        dtbWork.Columns.Add("NAME", GetType(String))
-        dtbWork.Columns.Add("POSY", GetType(Int32))
-        dtbWork.Columns.Add("FROM", GetType(String))
-        ' Rows write this column as "TO". The DataTable still finds it, because column names are
-        ' matched without case when only one column fits.
-        dtbWork.Columns.Add("To", GetType(String))
-        dtbWork.Columns.Add("TOFLAG", GetType(Int32))
+        dtbtitle.Columns.Add("NAME", GetType(String))
+        dtbtitle.Columns.Add("POSY", GetType(Int32))
+        dtbtitle.Columns.Add("FROM", GetType(String))
+        dtbtitle.Columns.Add("TO", GetType(String))
+        dtbtitle.Columns.Add("TOFLAG", GetType(Int32))
 
 
         ' With these defaults, rows that never set TO or TOFLAG read as "" and 0, so their To part
         ' stays hidden.
-        dtbWork.Columns("NAME").DefaultValue = ""
-        dtbWork.Columns("POSY").DefaultValue = 0
-        dtbWork.Columns("FROM").DefaultValue = ""
-        dtbWork.Columns("To").DefaultValue = ""
-        dtbWork.Columns("TOFLAG").DefaultValue = 0
-
-        dtbtitle = dtbWork
+        dtbtitle.Columns("NAME").DefaultValue = ""
+        dtbtitle.Columns("POSY").DefaultValue = 0
+        dtbtitle.Columns("FROM").DefaultValue = ""
+        dtbtitle.Columns("TO").DefaultValue = ""
+        dtbtitle.Columns("TOFLAG").DefaultValue = 0
     End Sub
     '詳細サブルーチン
     '77 -------------------------------------
@@ -1034,13 +1021,12 @@ Public Class RptMT2164_Out
     End Sub
     '77  ----------------------------------------------------
     Private Sub Sub検索条件設定(ByVal dtbTitle As DataTable, ByVal intmax As Integer)
-        Dim J As Integer = 0
         ' This local i hides the class-level stripe counter, so the loop leaves the row colours
         ' alone.
         Dim i As Integer
         Dim dtbRow As DataRow
 
-        For i = J To intmax
+        For i = 0 To intmax
             dtbRow = dtbTitle.Rows(i)
             Select Case i
                 Case 0

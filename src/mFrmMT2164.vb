@@ -803,8 +803,7 @@ Public Class mFrmMT2164
     ''' strData needs at least 39 items. The flags go through CBool, so "1" gives True and "0" gives
     ''' False.
     ''' </summary>
-    Private Sub subチェックボックス定義変換処理(ByVal strData() As String, ByVal intI As Integer)     '06/06/22 Add
-        Dim i As Integer = intI
+    Private Sub subチェックボックス定義変換処理(ByVal strData() As String, ByVal i As Integer)     '06/06/22 Add
         With gudtチェックボックス項目Data(i)
             .mintFlag = CInt(strData(1))
             .mstrGbxNm = strData(2)
@@ -855,8 +854,7 @@ Public Class mFrmMT2164
     End Sub
 
     '06/06/22 Add
-    Private Sub subラジオボックス定義変換処理(ByVal strData() As String, ByVal intI As Integer)
-        Dim i As Integer = intI
+    Private Sub subラジオボックス定義変換処理(ByVal strData() As String, ByVal i As Integer)
         With gudtラジオボックス項目Data(i)
             .mintFlag = CInt(strData(1))
             .mstrGbxNm = strData(2)
@@ -906,8 +904,7 @@ Public Class mFrmMT2164
     ''' Every index used here must exist in strData. A shorter record throws, and a blank numeric
     ''' field throws InvalidCastException.
     ''' </summary>
-    Private Sub sub各項目定義変換処理(ByVal strData() As String, ByVal intI As Integer)
-        Dim i As Integer = intI
+    Private Sub sub各項目定義変換処理(ByVal strData() As String, ByVal i As Integer)
         gudt項目Data(i).mstrName = strData(1)
 
         gudt項目Data(i).mintFlag = CInt(strData(2))
@@ -926,7 +923,7 @@ Public Class mFrmMT2164
         Else
             gudt項目Data(i).mintToTxtFlag = 0
         End If
-        If intI = C_品番 Then
+        If i = C_品番 Then
             gudt項目Data(i).mstrInitFrom = strData(13)
             gudt項目Data(i).mstrInitTo = strData(14).Trim 'Ver2.20.00 2015.01.09
         Else
@@ -962,8 +959,7 @@ Public Class mFrmMT2164
 
     End Sub
     '06/01/05 Add
-    Private Sub sub帳票ヘッダー項目定義変換処理(ByVal strData() As String, ByVal intI As Integer)
-        Dim i As Integer = intI
+    Private Sub sub帳票ヘッダー項目定義変換処理(ByVal strData() As String, ByVal i As Integer)
 
         gudt帳票ヘッダー項目Data(i).mstrHeaderNm1 = strData(1)
         gudt帳票ヘッダー項目Data(i).mstrHeaderNm2 = strData(2)
@@ -1179,7 +1175,6 @@ Public Class mFrmMT2164
 
 #Region "ＣＳＶファイル書込み処理"
     Private Sub subＣＳＶ書出処理()
-        Dim strCsvFileName As String
         Dim intR As Integer
         With gobjCommDB
             If .FncGET_MSG(26, 26) = True Then
@@ -1202,7 +1197,6 @@ Public Class mFrmMT2164
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".CSV"
 
         gobjCommDB.pfcCSV_Write_Main()
-        strCsvFileName = gobjCommDB.mstrCSV_Write_File_Name
         intR = gobjCommDB.mintCSV_Write_Status
 
         ' For the status, 0 means go ahead. 1 shows message 21, 2 shows message 22, and any other
@@ -1944,7 +1938,6 @@ Public Class mFrmMT2164
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".PDF"
 
         gobjCommDB.pfcCSV_Write_Main()
-        Dim strCsvFileName As String = gobjCommDB.mstrCSV_Write_File_Name
         Dim intR As Integer = gobjCommDB.mintCSV_Write_Status
 
         Select Case intR
