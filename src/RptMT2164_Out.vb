@@ -21,7 +21,7 @@ Public Class RptMT2164_Out
     ''' <summary>
     ''' Row stripe counter. DataInitialize sets it to 0 and each store header sets it to 1.
     ''' </summary>
-    Dim i As Integer = 1 '行の色(背景)
+    Dim mint行色 As Integer = 1 '行の色(背景)
     Private mintGyo As Integer
     Private mintDataMax As Integer
     ''' <summary>
@@ -333,7 +333,7 @@ Public Class RptMT2164_Out
 
         '   データをフィールドに格納
 
-        i = 0
+        mint行色 = 0
         '初期値設定
         mintPage = 0
         mintGyo = 0
@@ -442,14 +442,14 @@ Public Class RptMT2164_Out
         ' under their store. The texts are whatever the header and card footer labels hold when
         ' this detail row is formatted.
         Me.Detail.AddBookmark("(店舗：" & lblTenpoCD.Text & ")" & lblTenpoNM.Text & "\" & "(ｸﾚｼﾞｯﾄ:" & lblCREJIT.Text & ")" & lblCrejitNm.Text)
-        ' Even counts give WhiteSmoke and odd counts give White. Because GrpHead_Format resets i,
-        ' the pattern restarts at each store.
-        If i Mod 2 = 0 Then
+        ' Even counts give WhiteSmoke and odd counts give White. Because GrpHead_Format resets the
+        ' counter, the pattern restarts at each store.
+        If mint行色 Mod 2 = 0 Then
             Detail.BackColor = System.Drawing.Color.WhiteSmoke
         Else
             Detail.BackColor = System.Drawing.Color.White
         End If
-        i = i + 1
+        mint行色 = mint行色 + 1
 
     End Sub
 
@@ -474,7 +474,7 @@ Public Class RptMT2164_Out
 
         ' Restarts the stripe counter for each store. The first detail row under every header is
         ' then White (1 Mod 2 = 1), and the next one WhiteSmoke.
-        i = 1
+        mint行色 = 1
 
 
     End Sub
@@ -634,8 +634,6 @@ Public Class RptMT2164_Out
     '77 -------------------------------------
     Private Sub Sub検索条件格納(ByRef dtbTitle As DataTable, ByRef intJ As Integer)
         Dim dtbrow As DataRow
-        ' This local i hides the class-level stripe counter, so the loop leaves the row colours
-        ' alone.
         Dim i As Integer
 
         For i = C_店舗 To C_年月日４
@@ -1021,8 +1019,6 @@ Public Class RptMT2164_Out
     End Sub
     '77  ----------------------------------------------------
     Private Sub Sub検索条件設定(ByVal dtbTitle As DataTable, ByVal intmax As Integer)
-        ' This local i hides the class-level stripe counter, so the loop leaves the row colours
-        ' alone.
         Dim i As Integer
         Dim dtbRow As DataRow
 
