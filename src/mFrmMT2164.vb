@@ -1840,7 +1840,7 @@ Public Class mFrmMT2164
                             gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
                             ' The viewer opens only for status 0. Its status messages differ from
                             ' the CSV ones: 1 shows 22 and 2 shows 23.
-                            intStatus = subPDFFile_Out()
+                            intStatus = fncPDFFile_Out()
                             If intStatus = 0 Then
                                 gintPrintType = 3
                                 ' PDFビュワー
@@ -1903,11 +1903,11 @@ Public Class mFrmMT2164
     ''' </summary>
     Private Sub sub店舗_範囲_To_集計()
         Dim intS As Integer
-        Dim intTree As Integer
+        Dim intSet As Integer
         Dim intTENPO_Max As Integer
         intTENPO_Max = gFrmプリント範囲.gFrm店舗選択.mintTenpo_Max
         With gFrmモニター明細
-            intTree = -1
+            intSet = -1
             .gPara基本(3).blnWhereFlag = True
             ' ReDim to -1 gives an empty array, so the first selection becomes element 0.
             ReDim .mudtTENPO_SET(-1)
@@ -1916,10 +1916,10 @@ Public Class mFrmMT2164
 
             For intS = 0 To intTENPO_Max - 1 Step 1
                 If gFrmプリント範囲.gFrm店舗選択.mudtTENPO_SET(intS).blnTSEL = True Then
-                    intTree = intTree + 1
-                    .mintTENPO_Free_MAX = intTree + 1
-                    ReDim Preserve .mudtTENPO_SET(intTree)
-                    .mudtTENPO_SET(intTree) = gFrmプリント範囲.gFrm店舗選択.mudtTENPO_SET(intS).intCd
+                    intSet = intSet + 1
+                    .mintTENPO_Free_MAX = intSet + 1
+                    ReDim Preserve .mudtTENPO_SET(intSet)
+                    .mudtTENPO_SET(intSet) = gFrmプリント範囲.gFrm店舗選択.mudtTENPO_SET(intS).intCd
                 End If
             Next
         End With
@@ -1927,7 +1927,7 @@ Public Class mFrmMT2164
 #End Region
 
 #Region "　ＰＤＦ書込処理"
-    Private Function subPDFFile_Out() As Integer
+    Private Function fncPDFFile_Out() As Integer
 
         ' The CSV file-selection fields are reused to pick the PDF path and name.
         gobjCommDB.mstrCSV_Write_Title = Replace(Replace(gHeaderTitle, "　", ""), " ", "") & "ＰＤＦ書出し"
